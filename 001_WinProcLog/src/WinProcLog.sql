@@ -1,0 +1,1 @@
+CREATE TABLE TBL_ProcLog (LogDate DATETIME, ProcName TEXT(32), ProcVal DOUBLE);
