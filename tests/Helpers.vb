@@ -17,8 +17,8 @@ Module Helpers
     End Function
 
     ''' <summary>Raises a Private event handler of a form, as the control's event would.</summary>
-    Public Sub Raise(ByVal target As Object, ByVal handler As String, Optional ByVal e As EventArgs = Nothing)
-        target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {Nothing, e})
+    Public Sub Raise(ByVal target As Object, ByVal handler As String)
+        target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {Nothing, Nothing})
     End Sub
 
     ''' <summary>Rows of a day file, read straight from the SQLite file that the stand-in writes.</summary>
