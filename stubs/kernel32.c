@@ -1,15 +1,17 @@
 /* Stand-in for kernel32's GetSystemInfo, which Mono cannot load off Windows (DllNotFoundException).
    The WinProcLog build makes it into libkernel32.so beside the exe, where Mono finds it for
-   DllImport("kernel32"). It fills SYSTEM_INFO as frmMain declares it: nine 32-bit fields. */
+   DllImport("kernel32"). It fills SYSTEM_INFO in the Windows layout, where the two addresses and the
+   processor mask are pointer-sized. */
+#include <stdint.h>
 #include <string.h>
 #include <unistd.h>
 
 typedef struct {
     int dwOemID;
     int dwPageSize;
-    int lpMinimumApplicationAddress;
-    int lpMaximumApplicationAddress;
-    int dwActiveProcessorMask;
+    void *lpMinimumApplicationAddress;
+    void *lpMaximumApplicationAddress;
+    uintptr_t dwActiveProcessorMask;
     int dwNumberOfProcessors;
     int dwProcessorType;
     int dwAllocationGranularity;

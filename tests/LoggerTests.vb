@@ -15,6 +15,8 @@ Public Class LoggerTests
             Assert.StartsWith("WinProcLog (Ver.", frm.Text)
             Assert.Equal("WinProcLogを実行中です。", frm.lblMessage.Text)
             Assert.Contains("WinProcLog.frmMain-----開始-----", TraceLog(BinDir).Substring(logged))
+            ' Per-process readings are divided by the processor count that GetSystemInfo gives.
+            Assert.Equal(Environment.ProcessorCount, CInt(frm.GetType.GetField("CpuNum", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frm)))
         End Using
     End Sub
 

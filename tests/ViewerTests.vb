@@ -95,6 +95,21 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub ShowDataOfOneProcessOrNoneShowsNoError()
+        Dim caption As String = Nothing
+        Using AnswerDialog(Sub(dialog)
+                               caption = dialog.Text
+                               dialog.Close()
+                           End Sub)
+            Dim grid As DataGridView = ShowDayFile(New Object() {"(Total)", "13:05:00", 2.0})
+            Assert.Equal("2.0", grid.Rows(13).Cells(1).Value)
+            Assert.Equal({13, 1}, {grid.CurrentCell.RowIndex, grid.CurrentCell.ColumnIndex})
+            Assert.Equal(0, ShowDayFile().Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Visible))
+        End Using
+        Assert.Null(caption)
+    End Sub
+
+    <Fact>
     Public Sub MaximumAndMinimumOfAnInterval()
         Form.rbtMax.Checked = True
         Assert.Equal("9.0", ShowDayFile(Day).Rows(13).Cells(1).Value)
@@ -156,8 +171,8 @@ Public Class ViewerTests
         Assert.Equal({12, 34, 800, 600}, {x, y, width, height})
     End Sub
 
-    ''' <summary>Answers the next modal dialog, which a timer of this thread finds while it is open.</summary>
-    Private Shared Sub AnswerDialog(ByVal answer As Action(Of Form))
+    ''' <summary>Answers the next modal dialog, which the returned timer of this thread finds while it is open.</summary>
+    Private Shared Function AnswerDialog(ByVal answer As Action(Of Form)) As Timer
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick, Sub()
                                    Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
@@ -166,7 +181,8 @@ Public Class ViewerTests
                                    answer(dialog)
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     Private Shared Function Controls(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))

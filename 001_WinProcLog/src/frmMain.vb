@@ -12,9 +12,9 @@ Public Class frmMain
     Private Structure SYSTEM_INFO
         Public dwOemID As Integer
         Public dwPageSize As Integer
-        Public lpMinimumApplicationAddress As Integer
-        Public lpMaximumApplicationAddress As Integer
-        Public dwActiveProcessorMask As Integer
+        Public lpMinimumApplicationAddress As IntPtr
+        Public lpMaximumApplicationAddress As IntPtr
+        Public dwActiveProcessorMask As IntPtr
         Public dwNumberOfProcessors As Integer
         Public dwProcessorType As Integer
         Public dwAllocationGranularity As Integer
@@ -87,9 +87,10 @@ Public Class frmMain
 
             If UBound(args) >= 1 Then
                 If IsNumeric(args(1)) Then
-                    If Val(args(1)) > 0 Then
+                    If Math.Round(Val(args(1)) * 1000) >= 1 And Val(args(1)) * 1000 <= Integer.MaxValue Then
                         ' The argument is in seconds, for example "2.5" gives 2500 ms. A value
-                        ' that is not numeric or not positive keeps the default.
+                        ' that is not numeric, rounds to under 1 ms or exceeds the timer's range keeps
+                        ' the default.
                         PerTimer = CInt(Val(args(1)) * 1000)
                     End If
                 End If
@@ -121,7 +122,7 @@ Public Class frmMain
 
     Private Sub PerCntInit()
         ' Slot 0 holds the total counter when it can be read. If it cannot, the count stays 0 and
-        ' slot 0 is taken by the first instance.
+        ' slot 0 goes back to the per-process counter for the first instance.
         PerCntn = 0
         Try
             PerCnts(Me.PerCntn).CategoryName = clsEnv.Fields.CategoryName1
@@ -131,7 +132,8 @@ Public Class frmMain
             PerCnts(Me.PerCntn).NextValue()
             PerCntn += 1
         Catch ex As Exception
-
+            PerCnts(Me.PerCntn).CategoryName = clsEnv.Fields.CategoryName2
+            PerCnts(Me.PerCntn).CounterName = clsEnv.Fields.CounterName2
         End Try
 
         Dim PcCat2 As New PerformanceCounterCategory(clsEnv.Fields.CategoryName2)

@@ -191,13 +191,13 @@ Public Class frmMain
             '==DataGridView列設定
             obj.ColumnCount = dt.Rows.Count + 1
             ' Column 0 is the time column and columns 1 onward are the processes in ProcName
-            ' order. Freezing column 2 requires at least two processes; with one, Item(2) throws.
+            ' order. Columns 1 and 2 are frozen where the file has that many processes.
             obj.Columns.Item(0).Frozen = True
             obj.Columns.Item(0).Width = 65
             obj.Columns.Item(0).HeaderText = "HH:MM:SS"
             obj.Columns.Item(0).SortMode = DataGridViewColumnSortMode.NotSortable
-            obj.Columns.Item(1).Frozen = True
-            obj.Columns.Item(2).Frozen = True
+            If obj.ColumnCount > 1 Then obj.Columns.Item(1).Frozen = True
+            If obj.ColumnCount > 2 Then obj.Columns.Item(2).Frozen = True
             For i As Integer = 0 To dt.Rows.Count - 1
                 obj.Columns.Item(i + 1).Width = 65
                 obj.Columns.Item(i + 1).HeaderText = dt.Rows(i)("ProcName")
@@ -319,7 +319,7 @@ Public Class frmMain
             chkCpu1Per_CheckedChanged(Nothing, Nothing)
 
             '==先頭行を選択
-            obj.CurrentCell = dgvList.Rows(n0).Cells(2)
+            If n0 < obj.RowCount Then obj.CurrentCell = dgvList.Rows(n0).Cells(Math.Min(2, obj.ColumnCount - 1))
             obj.Focus()
 
         Catch ex As Exception
