@@ -11,19 +11,19 @@ Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Frame 0 is this method; its class and name label the trace log and error messages.
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
 
-            WriteTraceLog(funcnm & "-----開始-----", Nothing)
+            WriteTraceLog(clsnm & "-----開始-----", Nothing)
 
             '==環境情報取得
             clsEnv.initialize()
 
             ' ライセンスキー確認
             If clsLicense.LicCheck() = False Then
-                WriteTraceLog(funcnm & "." & subnm & "---ライセンスキーが無効です。", Nothing)
+                WriteTraceLog(clsnm & "." & funcnm & "---ライセンスキーが無効です。", Nothing)
                 MessageBox.Show("ライセンスキーが無効です。", clsMain.ProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End
             End If
@@ -92,7 +92,7 @@ Public Class frmMain
             m_FormInit = True
 
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         Finally
         End Try
     End Sub
@@ -105,8 +105,8 @@ Public Class frmMain
     '*********************************************************************
     Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
 
@@ -132,10 +132,10 @@ Public Class frmMain
             '==サイズ情報を保存
             clsFormInfo.SaveFromSize(Me.Name, Me.Left, Me.Top, Me.Width, Me.Height, Me.WindowState)
 
-            WriteTraceLog(funcnm & "-----終了-----", Nothing)
+            WriteTraceLog(clsnm & "-----終了-----", Nothing)
 
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         End Try
     End Sub
 
@@ -147,8 +147,8 @@ Public Class frmMain
     '*********************************************************************
     Private Sub btnSel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSel.Click
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
 
@@ -323,7 +323,7 @@ Public Class frmMain
             obj.Focus()
 
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         Finally
             ' This has its own Try so that a failing Disconnect cannot replace the error already
             ' reported.
@@ -342,8 +342,8 @@ Public Class frmMain
     '*********************************************************************
     Private Sub chkCpu1Per_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCpu1Per.CheckedChanged
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
             Dim obj As DataGridView = dgvList
@@ -385,7 +385,7 @@ Public Class frmMain
             Application.DoEvents()
 
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         Finally
         End Try
     End Sub
@@ -510,8 +510,8 @@ Public Class frmMain
     '*********************************************************************
     Private Sub dgvList_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvList.CurrentCellChanged
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
             If m_FormInit AndAlso dgvList.CurrentCell IsNot Nothing Then
@@ -521,7 +521,7 @@ Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         Finally
         End Try
     End Sub
@@ -535,14 +535,14 @@ Public Class frmMain
     Private Sub rbtAve_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) _
                         Handles rbtAve.CheckedChanged, rbtMin.CheckedChanged, rbtMax.CheckedChanged
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
             If m_FormInit = True Then
             End If
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         Finally
         End Try
     End Sub
@@ -555,8 +555,8 @@ Public Class frmMain
     '*********************************************************************
     Private Sub btnFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFile.Click
         Dim objStackTrace As New System.Diagnostics.StackTrace(False)
-        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
-        Dim subnm As String = objStackTrace.GetFrame(0).GetMethod.Name
+        Dim clsnm As String = objStackTrace.GetFrame(0).GetMethod.ReflectedType.FullName
+        Dim funcnm As String = objStackTrace.GetFrame(0).GetMethod.Name
 
         Try
             Dim nowpath As String = AppDomain.CurrentDomain.BaseDirectory
@@ -571,7 +571,7 @@ Public Class frmMain
                 txtFile.Text = dlgReadFile.FileName
             End If
         Catch ex As Exception
-            SystemError(funcnm & "." & subnm, ex)
+            SystemError(clsnm & "." & funcnm, ex)
         Finally
         End Try
     End Sub
