@@ -164,15 +164,15 @@ Public Class frmMain
             m_ObjDb.Connect()
 
             '==集計時間間隔設定
-            Dim lPowLen As Integer = 3600
+            Dim lIntervalSec As Integer = 3600
             If rbtHour.Checked Then
-                lPowLen = 3600
+                lIntervalSec = 3600
             ElseIf rbtMin30.Checked Then
-                lPowLen = 30 * 60
+                lIntervalSec = 30 * 60
             ElseIf rbtMin10.Checked Then
-                lPowLen = 10 * 60
+                lIntervalSec = 10 * 60
             ElseIf rbtMin1.Checked Then
-                lPowLen = 1 * 60
+                lIntervalSec = 1 * 60
             End If
 
             Dim obj As DataGridView = dgvList
@@ -205,7 +205,7 @@ Public Class frmMain
             Next i
 
             '==集計配列(0)作成
-            Dim ProcBuf(86400 / lPowLen - 1, obj.ColumnCount - 1) As Double
+            Dim ProcBuf(86400 / lIntervalSec - 1, obj.ColumnCount - 1) As Double
             '==集計配列(1)作成
             Dim ProcCns(UBound(ProcBuf, 1), UBound(ProcBuf, 2)) As Double
             '==集計配列(2)作成
@@ -215,16 +215,16 @@ Public Class frmMain
             Application.DoEvents()
 
             '==プロセス毎にSQL実行
-            For ro As Integer = 0 To obj.ColumnCount - 1
+            For cl As Integer = 0 To obj.ColumnCount - 1
                 ' Bar 1 runs 10-70 during the queries and 70-100 while rows are built. Bar 2
                 ' restarts for each phase.
-                stbProgress1.Value = ro * 60 / obj.ColumnCount + 10
-                stbProgress2.Value = ro * 90 / obj.ColumnCount + 10
+                stbProgress1.Value = cl * 60 / obj.ColumnCount + 10
+                stbProgress2.Value = cl * 90 / obj.ColumnCount + 10
                 Application.DoEvents()
 
                 '==プロセス情報取得
                 dt = m_ObjDb.ExecuteSqlS("SELECT * FROM TBL_ProcLog WHERE ProcName " & _
-                                         m_ObjDb.ToDbValW(obj.Columns(ro).HeaderText, clsOleDb.DBCTY.STR, "=") & _
+                                         m_ObjDb.ToDbValW(obj.Columns(cl).HeaderText, clsOleDb.DBCTY.STR, "=") & _
                                          " ORDER BY LogDate ASC")
                 '==DataTableの最初から順に集計
                 For i As Integer = 0 To dt.Rows.Count - 1
@@ -235,31 +235,31 @@ Public Class frmMain
                     ' Only the time of day counts; the date is dropped. Int floors, so 13:45:10 at
                     ' 30 minutes gives 49510 / 1800 = 27.5, which lands in bucket 27, the one
                     ' starting at 13:30:00. 86399 seconds at 1 minute gives 1439, the last index.
-                    Dim Ptime As Integer = Int(ts.TotalSeconds / lPowLen)
+                    Dim Ptime As Integer = Int(ts.TotalSeconds / lIntervalSec)
                     '==処理値を求める
                     Dim PVal As Double = dt.Rows(i)("ProcVal")
 
                     If rbtAve.Checked Then
                         '==平均を求める
                         '==集計配列(0)に加算
-                        ProcBuf(Ptime, ro) = ProcBuf(Ptime, ro) + PVal
+                        ProcBuf(Ptime, cl) = ProcBuf(Ptime, cl) + PVal
                         '==集計配列(1)に回数をカウント
-                        ProcCns(Ptime, ro) = ProcCns(Ptime, ro) + 1
+                        ProcCns(Ptime, cl) = ProcCns(Ptime, cl) + 1
                     ElseIf rbtMax.Checked Then
                         '==最大を求める
-                        If ProcCns(Ptime, ro) <= 0 Or ProcBuf(Ptime, ro) < PVal Then
+                        If ProcCns(Ptime, cl) <= 0 Or ProcBuf(Ptime, cl) < PVal Then
                             '==集計配列(0)に設定
-                            ProcBuf(Ptime, ro) = PVal
+                            ProcBuf(Ptime, cl) = PVal
                             '==集計配列(1)をセット
-                            ProcCns(Ptime, ro) = 1
+                            ProcCns(Ptime, cl) = 1
                         End If
                     ElseIf rbtMin.Checked Then
                         '==最小値を求める
-                        If ProcCns(Ptime, ro) <= 0 Or ProcBuf(Ptime, ro) > PVal Then
+                        If ProcCns(Ptime, cl) <= 0 Or ProcBuf(Ptime, cl) > PVal Then
                             '==集計配列(0)に設定
-                            ProcBuf(Ptime, ro) = PVal
+                            ProcBuf(Ptime, cl) = PVal
                             '==集計配列(1)をセット
-                            ProcCns(Ptime, ro) = 1
+                            ProcCns(Ptime, cl) = 1
                         End If
                     End If
                 Next
@@ -269,7 +269,7 @@ Public Class frmMain
             Application.DoEvents()
 
             Dim basetime As Date = Now.Date
-            Dim n0 As Integer = 999999999
+            Dim nFirstRow As Integer = 999999999
             '==集計時間単位にDataGridViewの行追加
             For ro As Integer = 0 To UBound(ProcBuf, 1)
                 stbProgress1.Value = ro * 30 / (UBound(ProcBuf, 1) + 1) + 70
@@ -286,7 +286,7 @@ Public Class frmMain
                         ' mode the values 2, 4 and 9 give 15 / 3 = "5.0".
                         ProcStr(ro, cl) = (ProcBuf(ro, cl) / ProcCns(ro, cl)).ToString("0.0")
                         '==値が設定されるレコードの先頭行を求める
-                        If n0 > 0 Then If n0 > ro Then n0 = ro
+                        If nFirstRow > 0 Then If nFirstRow > ro Then nFirstRow = ro
                         bIsProcData = True
                     End If
                 Next cl
@@ -296,7 +296,7 @@ Public Class frmMain
                 NewRow.CreateCells(obj)
 
                 '==時刻格納
-                NewRow.Cells(0).Value = basetime.AddSeconds(ro * lPowLen).ToString("HH:mm:ss")
+                NewRow.Cells(0).Value = basetime.AddSeconds(ro * lIntervalSec).ToString("HH:mm:ss")
                 If bIsProcData Then
                     '==行データ格納
                     For cl As Integer = 1 To UBound(ProcStr, 2)
@@ -319,7 +319,7 @@ Public Class frmMain
             chkCpu1Per_CheckedChanged(Nothing, Nothing)
 
             '==先頭行を選択
-            If n0 < obj.RowCount Then obj.CurrentCell = dgvList.Rows(n0).Cells(Math.Min(2, obj.ColumnCount - 1))
+            If nFirstRow < obj.RowCount Then obj.CurrentCell = dgvList.Rows(nFirstRow).Cells(Math.Min(2, obj.ColumnCount - 1))
             obj.Focus()
 
         Catch ex As Exception
