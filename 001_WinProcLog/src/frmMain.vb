@@ -189,17 +189,17 @@ Public Class frmMain
                     Try
                         ' The idle instance is stored under DataLabel2 instead of its own name.
                         If PerCnts(i).InstanceName.ToLower = "idle" Then
-                            Dim Val1 As Double = PerCnts(i).NextValue
+                            Dim ProcVal As Double = PerCnts(i).NextValue
                             ' A process reading can reach 100 per processor; with 4 processors,
                             ' 200 is stored as 50.
-                            Val1 = Val1 / CpuNum
+                            ProcVal = ProcVal / CpuNum
                             Me.m_ObjDb.ExecuteSqlS("INSERT INTO TBL_ProcLog(LogDate,ProcName,ProcVal) VALUES(" &
                                                     m_ObjDb.ToDbVal(LogDate, clsOleDb.DBCTY.DTM) & "," &
                                                     m_ObjDb.ToDbVal(clsEnv.Fields.DataLabel2, clsOleDb.DBCTY.STR) & "," &
-                                                    m_ObjDb.ToDbVal(Val1, clsOleDb.DBCTY.NUM) & ")")
+                                                    m_ObjDb.ToDbVal(ProcVal, clsOleDb.DBCTY.NUM) & ")")
                         Else
-                            Dim Val1 As Double = PerCnts(i).NextValue
-                            Val1 = Val1 / CpuNum
+                            Dim ProcVal As Double = PerCnts(i).NextValue
+                            ProcVal = ProcVal / CpuNum
                             Dim ProcName As String = PerCnts(i).InstanceName
                             If ProcName.Length > 32 Then
                                 ProcName = ProcName.Substring(0, 32)
@@ -207,7 +207,7 @@ Public Class frmMain
                             Me.m_ObjDb.ExecuteSqlS("INSERT INTO TBL_ProcLog(LogDate,ProcName,ProcVal) VALUES(" &
                                                     m_ObjDb.ToDbVal(LogDate, clsOleDb.DBCTY.DTM) & "," &
                                                     m_ObjDb.ToDbVal(ProcName, clsOleDb.DBCTY.STR) & "," &
-                                                    m_ObjDb.ToDbVal(Val1, clsOleDb.DBCTY.NUM) & ")")
+                                                    m_ObjDb.ToDbVal(ProcVal, clsOleDb.DBCTY.NUM) & ")")
                         End If
                         'コミット
                         Call m_ObjDb.CommitTransaction()
